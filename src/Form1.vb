@@ -341,7 +341,7 @@ Public Class Form1
                 ' A listed category folder that now holds nothing is removed.
                 ' ThrowIfDirectoryNonEmpty keeps it if something arrives between the count and the
                 ' delete.
-                If ListBox1.FindString(Categories(MyI, 4)) > -1 And Not Categories(MyI, 4) = "" Then
+                If Not Categories(MyI, 4) = "" AndAlso ListBox1.FindString(Categories(MyI, 4)) > -1 Then
                     If System.IO.Directory.GetDirectories(Categories(MyI, 1) & Categories(MyI, 4)).Length + System.IO.Directory.GetFiles(Categories(MyI, 1) & Categories(MyI, 4)).Length < 1 Then
                         My.Computer.FileSystem.DeleteDirectory(Categories(MyI, 1) & Categories(MyI, 4), FileIO.DeleteDirectoryOption.ThrowIfDirectoryNonEmpty)
                     End If
