@@ -236,10 +236,8 @@ Public Class Form1
                     Next
                 End If
             Next
-            ' Inserting at the selected index before removing the old item keeps the category in
-            ' the same place.
-            ListBox1.Items.Insert(ListBox1.SelectedIndex, Category)
-            ListBox1.Items.Remove(ListBox1.SelectedItem)
+            ' Setting the item at the selected index keeps the category in the same place.
+            ListBox1.Items(ListBox1.SelectedIndex) = Category
             ListBox1.SelectedItem = Category
         Else
             MsgBox("Категория """ & Category & """ уже существует", MsgBoxStyle.Information)

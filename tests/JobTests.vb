@@ -39,6 +39,21 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub RenameCategoryAndRefusal()
+        Directory.CreateDirectory(Path.Combine(Common, "Sorted"))
+        Form.ListBox1.SelectedItem = "Sorted"
+        Dim dialogs As New Dialogs("Утилиты", "OK", "Избранное", "OK")
+        Form.IzmenitImyCategiry.PerformClick()
+        Assert.Equal("Категория ""Утилиты"" уже существует", dialogs.Said(1))
+        Form.IzmenitImyCategiry.PerformClick()
+        Assert.True(Directory.Exists(Path.Combine(Common, "Избранное")) And File.Exists(Path.Combine(User, "Избранное", "Notes.lnk")))
+        Assert.Equal({"Избранное", "Избранное"}, {Form.ListBox1.Items(10), Form.ListBox1.SelectedItem})
+        Assert.Equal({"Notes.lnk"}, Checked())
+        Form.Button5.PerformClick()
+        Assert.Equal({"Избранное"}, File.ReadAllLines(Ini))
+    End Sub
+
+    <Fact>
     Public Sub ExecuteMovesEntries()
         Form.ListBox1.SelectedItem = "Sorted"
         Tick("Calc.lnk", True)
