@@ -179,8 +179,9 @@ Public Class Form1
                     If Trim(Categories(MyJ, 2)) = ListBox1.SelectedItem And Trim(Categories(MyJ, 3)) <> ListBox1.SelectedItem Then Categories(MyJ, 3) = ""
                 Next
 
-                ListBox1.Items.Remove(ListBox1.SelectedItem)
+                Category = ListBox1.SelectedItem
                 ListBox1.SelectedIndex = 0
+                ListBox1.Items.Remove(Category)
 
             End If
         Else
@@ -256,6 +257,9 @@ Public Class Form1
         ProgressBar1.Minimum = 0
         ProgressBar1.Maximum = Categories.Length / 5
         MyK = 0
+        ' Under Mono, adding an item to the sorted list reselects the selected entry, which would
+        ' raise its tick handler and assign it to this category; so nothing stays selected.
+        CheckedListBox1.SelectedIndex = -1
 
         For MyJ = 0 To (Categories.Length / 5 - 1)
             If Categories(MyJ, 0) <> Nothing Then

@@ -39,6 +39,43 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub SelectingCategoryShowsItsEntries()
+        Form.ListBox1.SelectedItem = "Sorted"
+        Assert.Equal({"Calc.lnk", "Notes.lnk", "Paint.lnk", "WinRAR"}, Listed())
+        Assert.Equal({"Notes.lnk"}, Checked())
+        Assert.True(Form.Udalit_kategoriu.Enabled And Form.IzmenitImyCategiry.Enabled)
+        Form.ListBox1.SelectedItem = "Утилиты"
+        Assert.DoesNotContain("Word.lnk", Listed())
+        Assert.Empty(Checked())
+        Assert.False(Form.Udalit_kategoriu.Enabled Or Form.IzmenitImyCategiry.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub TickAssignsAndUntickReturnsToRoot()
+        Form.ListBox1.SelectedItem = "Sorted"
+        Tick("Notes.lnk", False)
+        Tick("Calc.lnk", True)
+        Form.ListBox1.SelectedItem = "Офисные"
+        Assert.Equal({"Notes.lnk", "Paint.lnk", "WinRAR", "Word.lnk"}, Listed())
+        Assert.Equal({"Word.lnk"}, Checked())
+        Form.ListBox1.SelectedItem = "Sorted"
+        Assert.Equal({"Calc.lnk"}, Checked())
+    End Sub
+
+    <Fact>
+    Public Sub AddCategoryAndRefusals()
+        Dim dialogs As New Dialogs("Новая", New String("x"c, 41), "OK", "Утил", "OK")
+        Form.Dobavit_kategoriu.PerformClick()
+        Assert.Equal("Новая", Form.ListBox1.SelectedItem)
+        Assert.Contains("Новая", File.ReadAllText(Ini))
+        Form.Dobavit_kategoriu.PerformClick()
+        Form.Dobavit_kategoriu.PerformClick()
+        Assert.Equal({"Введите новую категорию", "Введите новую категорию", "Не рекомендуется название категории более 40 символов",
+                      "Введите новую категорию", "Категория ""Утил"" уже существует"}, dialogs.Said)
+        Assert.Equal(12, Form.ListBox1.Items.Count)
+    End Sub
+
+    <Fact>
     Public Sub RenameCategoryAndRefusal()
         Directory.CreateDirectory(Path.Combine(Common, "Sorted"))
         Form.ListBox1.SelectedItem = "Sorted"
@@ -51,6 +88,19 @@ Public Class JobTests
         Assert.Equal({"Notes.lnk"}, Checked())
         Form.Button5.PerformClick()
         Assert.Equal({"Избранное"}, File.ReadAllLines(Ini))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteCustomCategoryRefusesBuiltIn()
+        Form.ListBox1.SelectedItem = "Sorted"
+        Dim dialogs As New Dialogs("Yes", "OK")
+        Form.Udalit_kategoriu.PerformClick()
+        Assert.DoesNotContain("Sorted", Form.ListBox1.Items.Cast(Of String)())
+        Assert.Contains("Notes.lnk", Listed())
+        Assert.Equal({"Word.lnk"}, Checked())
+        Form.Udalit_kategoriu.Enabled = True
+        Form.Udalit_kategoriu.PerformClick()
+        Assert.Equal("Нельзя удалить данную категорию", dialogs.Said(1))
     End Sub
 
     <Fact>
@@ -67,5 +117,24 @@ Public Class JobTests
         Assert.True(File.Exists(Path.Combine(User, "Notes.lnk")))
         Assert.False(Directory.Exists(Path.Combine(User, "Sorted")))
         Assert.True(Form.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub CloseSavesCustomCategories()
+        Dim dialogs As New Dialogs("Новая", "OK")
+        Form.Dobavit_kategoriu.PerformClick()
+        Form.Button5.PerformClick()
+        Assert.True(Form.IsDisposed)
+        Assert.Equal({"Sorted", "Новая"}, File.ReadAllLines(Ini))
+        Using again = Shown()
+            Assert.Equal({"Sorted", "Новая"}, again.ListBox1.Items.Cast(Of String)().Skip(10))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HelpSaysThereIsNone()
+        Dim dialogs As New Dialogs("OK")
+        Form.F1.PerformClick()
+        Assert.Equal({"Помощи пока нет..."}, dialogs.Said)
     End Sub
 End Class
