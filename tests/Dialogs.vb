@@ -1,8 +1,7 @@
-Imports System.Reflection
-
 ' Answers the program's MsgBox and InputBox dialogs as a user would. Each reply goes to the next
 ' dialog that opens: typed into its text box, then OK, where it has one; else the button of that
-' name is pressed. What each dialog said is kept in Said.
+' name is pressed. What each dialog said is kept in Said (Mono's MessageBox form keeps it in
+' msgbox_text).
 Friend Class Dialogs
     Public ReadOnly Said As New List(Of String)
     Private ReadOnly Replies As Queue(Of String)

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ' One test a job, through Form1 as the program shows it, inside the stand-in profile.
 Public Class JobTests
     Implements IDisposable

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ' Lays out the two Start menu roots and ShOC.ini afresh inside the stand-in profile that
 ' stubs/windows-profile.sh makes, and refuses to touch them anywhere else.
 Friend Module Profile
