@@ -108,12 +108,12 @@ Public Class Form1
                     Select Case MyJ
                         Case 0
                             CheckedListBox1.Items.Add(MyAUF)
-                            TreeView1.Nodes.Add(MyAUF)
+                            TreeView1.Nodes.Add(MyAUF, MyAUF)
                         Case 1
                             ' The user root adds a name only if it is not listed yet, but the
                             ' entry still gets its own row.
-                            If CheckedListBox1.FindString(MyAUF) < 0 Then CheckedListBox1.Items.Add(MyAUF)
-                            If Not TreeView1.Parent.Equals(MyAUF) Then TreeView1.Nodes.Add(MyAUF)
+                            If CheckedListBox1.FindStringExact(MyAUF) < 0 Then CheckedListBox1.Items.Add(MyAUF)
+                            If Not TreeView1.Nodes.ContainsKey(MyAUF) Then TreeView1.Nodes.Add(MyAUF, MyAUF)
                     End Select
                     MyAUF = Dir()
                     MyI = MyI + 1
@@ -145,8 +145,9 @@ Public Class Form1
         Category = ""
         Category = Trim(InputBox("Введите новую категорию", "Категория", Category))
         ' FindString matches by case-insensitive prefix, so a name that begins an existing
-        ' category is refused too.
-        If ListBox1.FindString(Category) < 1 Then
+        ' category is refused too. An empty name matches the first category, and is let through to
+        ' the empty test below.
+        If ListBox1.FindString(Category) < 0 Or Category = "" Then
             ' A name longer than LenCat is not added; only the message is shown.
             If Len(Category) > LenCat Then
                 MsgBox("Не рекомендуется название категории более " & LenCat & " символов", MsgBoxStyle.Information, "Внимание")
@@ -221,7 +222,7 @@ Public Class Form1
             Category = ListBox1.SelectedItem
             Exit Sub
         End If
-        If ListBox1.FindString(Category) < 1 Then
+        If ListBox1.FindString(Category) < 0 Then
             ' The folders are renamed on disk at once, not when changes are applied.
             ' RenameDirectory takes only the new name, not a path.
             If My.Computer.FileSystem.DirectoryExists(MyPath(0) + ListBox1.SelectedItem) Then My.Computer.FileSystem.RenameDirectory(MyPath(0) + ListBox1.SelectedItem, Category)
@@ -268,14 +269,14 @@ Public Class Form1
                 If Categories(MyJ, 3) <> "" And Categories(MyJ, 3) <> ListBox1.SelectedItem Then
                     CheckedListBox1.Items.Remove(Categories(MyJ, 0))
                 ElseIf Categories(MyJ, 3) = ListBox1.SelectedItem Then
-                    If CheckedListBox1.FindString(Categories(MyJ, 0)) > -1 Then
-                        CheckedListBox1.SetItemChecked(CheckedListBox1.FindString(Categories(MyJ, 0)), True)
+                    If CheckedListBox1.FindStringExact(Categories(MyJ, 0)) > -1 Then
+                        CheckedListBox1.SetItemChecked(CheckedListBox1.FindStringExact(Categories(MyJ, 0)), True)
                     Else
                         CheckedListBox1.Items.Add(Categories(MyJ, 0))
-                        CheckedListBox1.SetItemChecked(CheckedListBox1.FindString(Categories(MyJ, 0)), True)
+                        CheckedListBox1.SetItemChecked(CheckedListBox1.FindStringExact(Categories(MyJ, 0)), True)
                     End If
-                ElseIf CheckedListBox1.FindString(Categories(MyJ, 0)) > -1 And ListBox1.FindString(Categories(MyJ, 0)) < 0 Then
-                    CheckedListBox1.SetItemChecked(CheckedListBox1.FindString(Categories(MyJ, 0)), False)
+                ElseIf CheckedListBox1.FindStringExact(Categories(MyJ, 0)) > -1 And ListBox1.FindStringExact(Categories(MyJ, 0)) < 0 Then
+                    CheckedListBox1.SetItemChecked(CheckedListBox1.FindStringExact(Categories(MyJ, 0)), False)
                 End If
                 ProgressBar1.Value = MyJ
             End If
