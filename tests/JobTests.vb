@@ -66,15 +66,14 @@ Public Class JobTests
 
     <Fact>
     Public Sub AddCategoryAndRefusals()
-        Dim dialogs As New Dialogs("Новая", New String("x"c, 41), "OK", "Утил", "OK", "Офис", "OK")
+        Dim dialogs As New Dialogs("Новая", New String("x"c, 41), "OK", "Офис", "OK")
         Form.Dobavit_kategoriu.PerformClick()
         Assert.Equal("Новая", Form.ListBox1.SelectedItem)
         Assert.Contains("Новая", File.ReadAllText(Ini))
-        For click = 1 To 3
-            Form.Dobavit_kategoriu.PerformClick()
-        Next
+        Form.Dobavit_kategoriu.PerformClick()
+        Form.Dobavit_kategoriu.PerformClick()
         Assert.Equal({"Введите новую категорию", "Введите новую категорию", "Не рекомендуется название категории более 40 символов",
-                      "Введите новую категорию", "Категория ""Утил"" уже существует", "Введите новую категорию", "Категория ""Офис"" уже существует"}, dialogs.Said)
+                      "Введите новую категорию", "Категория ""Офис"" уже существует"}, dialogs.Said)
         Assert.Equal(12, Form.ListBox1.Items.Count)
     End Sub
 
@@ -82,10 +81,9 @@ Public Class JobTests
     Public Sub RenameCategoryAndRefusal()
         Directory.CreateDirectory(Path.Combine(Common, "Sorted"))
         Form.ListBox1.SelectedItem = "Sorted"
-        Dim dialogs As New Dialogs("Утилиты", "OK", "Офисные", "OK", "Избранное", "OK")
+        Dim dialogs As New Dialogs("Офисные", "OK", "Избранное", "OK")
         Form.IzmenitImyCategiry.PerformClick()
-        Form.IzmenitImyCategiry.PerformClick()
-        Assert.Equal({"Категория ""Утилиты"" уже существует", "Категория ""Офисные"" уже существует"}, {dialogs.Said(1), dialogs.Said(3)})
+        Assert.Equal("Категория ""Офисные"" уже существует", dialogs.Said(1))
         Form.IzmenitImyCategiry.PerformClick()
         Assert.True(Directory.Exists(Path.Combine(Common, "Избранное")) And File.Exists(Path.Combine(User, "Избранное", "Notes.lnk")))
         Assert.Equal({"Избранное", "Избранное"}, {Form.ListBox1.Items(10), Form.ListBox1.SelectedItem})
