@@ -317,7 +317,7 @@ Public Class Form1
         ProgressBar1.Value = 0
     End Sub
 
-    Private Sub Vipolnit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Vypolnit.Click
+    Private Sub Vypolnit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Vypolnit.Click
         Dim MyI As Integer
         Dim MyAttributes As FileAttribute
         If MsgBox("Чтобы выполнить изменения нажмите ""Да""", MsgBoxStyle.YesNo, "Вопрос") = MsgBoxResult.Yes Then
