@@ -11,7 +11,6 @@ Public Class Form1
     Dim MyI, MyJ, MyK As Integer
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim CountItems As Integer
         'выясняем каким категориям пользователь дал другое имя до этого
         PathINI = Environment.ExpandEnvironmentVariables("%SystemRoot%") & "\"
         IniF = "ShOC.ini"
@@ -39,10 +38,6 @@ Public Class Form1
 
         MyCountItems = ListBox1.Items.Count
         Dim CountItemsListBox As Integer = ListBox1.Items.Count
-        Dim MySpis(CountItemsListBox) As String
-        For MyI = 0 To (CountItemsListBox - 1)
-            MySpis(MyI) = ListBox1.Items(MyI)
-        Next
         MyPath(0) = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders", "Common Programs", Nothing) + "\"
         'Общий путь в меню ПУСК
         MyPath(1) = My.Computer.FileSystem.SpecialDirectories.Programs + "\"
@@ -84,7 +79,6 @@ Public Class Form1
         MyI = 0
         MyJ = 0
         Do While MyJ <= 1
-            Dim StrLine = "Me.CheckedListBox" & Str(MyJ + 1) & ".Items.Add(MyAUF)"
             For MyK = 0 To (CountItemsListBox)
 
                 If MyK <> (CountItemsListBox) Then
@@ -131,9 +125,7 @@ Public Class Form1
         ' Category folders themselves are taken off the list, so one category cannot be ticked
         ' into another.
         For MyJ = 0 To (ListBox1.Items.Count - 1)
-            CountItems = CheckedListBox1.Items.Count - 1
             CheckedListBox1.Items.Remove(ListBox1.Items(MyJ))
-            CountItems = CountItems - 1
         Next
         ' Selecting the first category raises SelectedIndexChanged, which sets the ticks. The
         ' built-in list keeps index 0 valid.
@@ -194,14 +186,13 @@ Public Class Form1
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim MySTR As String
         Dim MyI As Integer
-        Dim encoding As System.Text.Encoding = System.Text.Encoding.ASCII
         MyCountItems = ListBox1.Items.Count
         ' MyCountItems was just set to the item count, so this test always holds and the file is
         ' rewritten on every close.
         If ListBox1.Items.Count > (MyCountItems - 1) Then
             ' Empties the file. ASCII writes no preamble, so the lines appended next start the
             ' file.
-            My.Computer.FileSystem.WriteAllText(PathINI & IniF, "", False, encoding)
+            My.Computer.FileSystem.WriteAllText(PathINI & IniF, "", False, System.Text.Encoding.ASCII)
             FileOpen(1, PathINI & IniF, OpenMode.Append)
             MyCountItems = ListBox1.Items.Count - 1
             ' Only custom categories, from MyCountCategoryDefault on, are saved. The built-in ones
@@ -293,11 +284,10 @@ Public Class Form1
 
 
     Private Sub CheckedListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckedListBox1.SelectedIndexChanged
-        Dim MyI, Kontrol As Integer
+        Dim MyI As Integer
         ProgressBar1.Show()
         ProgressBar1.Minimum = 0
         ProgressBar1.Maximum = Categories.Length / 5
-        Kontrol = 0
         For MyI = 0 To (Categories.Length / 5 - 1)
             ' Rows are matched by name, so entries with the same name under both roots follow the
             ' same tick.
@@ -309,7 +299,6 @@ Public Class Form1
                 Else
                     Categories(MyI, 3) = ""
                 End If
-                Kontrol = 1
             End If
             ProgressBar1.Value = MyI
         Next
