@@ -1,10 +1,10 @@
 Public Class Form1
-    Public MyAUF As String
+    Public MyEntry As String
     Public Category As String
     Public PathINI As String
     Public IniF As String
     Public Categories(0, 4) As String
-    Public StSp(3) As String
+    Public MyShellFolders(3) As String
     Public MyPath(3) As String
     Public MyCountItems As Integer
     Public MyCountCategoryDefault As Integer
@@ -42,13 +42,13 @@ Public Class Form1
         'Общий путь в меню ПУСК
         MyPath(1) = My.Computer.FileSystem.SpecialDirectories.Programs + "\"
         'Пользовательский путь в меню ПУСК
-        StSp(0) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\ShellNoRoam\MUICache", _
+        MyShellFolders(0) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\ShellNoRoam\MUICache", _
                "@shell32.dll,-21762", Nothing)
-        StSp(1) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\ShellNoRoam\MUICache", _
+        MyShellFolders(1) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\ShellNoRoam\MUICache", _
                "@shell32.dll,-21787", Nothing)
-        StSp(2) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\ShellNoRoam\MUICache", _
+        MyShellFolders(2) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\ShellNoRoam\MUICache", _
                "@shell32.dll,-21761", Nothing)
-        StSp(3) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\ShellNoRoam\MUICache", _
+        MyShellFolders(3) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\ShellNoRoam\MUICache", _
                    "@shell32.dll,-21773", Nothing)
         MyI = 0
         MyJ = 0
@@ -61,12 +61,12 @@ Public Class Form1
                 Else
                     Category = ""
                 End If
-                MyAUF = MyPath(MyJ) & Category
-                If My.Computer.FileSystem.DirectoryExists(MyAUF) Then
+                MyEntry = MyPath(MyJ) & Category
+                If My.Computer.FileSystem.DirectoryExists(MyEntry) Then
                     Dim MyFiles As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
                     Dim MyDir As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
-                    MyFiles = My.Computer.FileSystem.GetFiles(MyAUF)
-                    MyDir = My.Computer.FileSystem.GetDirectories(MyAUF)
+                    MyFiles = My.Computer.FileSystem.GetFiles(MyEntry)
+                    MyDir = My.Computer.FileSystem.GetDirectories(MyEntry)
                     MyI = MyI + MyFiles.Count + MyDir.Count
                 End If
             Next
@@ -87,13 +87,13 @@ Public Class Form1
                     Category = ""
                 End If
                 ' With the Directory attribute, Dir lists subfolders as well as files.
-                MyAUF = Dir(MyPath(MyJ) & Category & "\", FileAttribute.Directory)
+                MyEntry = Dir(MyPath(MyJ) & Category & "\", FileAttribute.Directory)
 
-                Do While MyAUF <> ""
+                Do While MyEntry <> ""
                     ' Column 0 is the entry name and column 1 its root. Column 2 is the folder it
                     ' was found in, column 3 the category it is ticked for, and column 4 the
                     ' folder it sits in now. An empty string means the root itself.
-                    Categories(MyI, 0) = MyAUF
+                    Categories(MyI, 0) = MyEntry
                     Categories(MyI, 1) = MyPath(MyJ)
                     Categories(MyI, 2) = Category
                     Categories(MyI, 3) = Category
@@ -101,15 +101,15 @@ Public Class Form1
 
                     Select Case MyJ
                         Case 0
-                            CheckedListBox1.Items.Add(MyAUF)
-                            TreeView1.Nodes.Add(MyAUF, MyAUF)
+                            CheckedListBox1.Items.Add(MyEntry)
+                            TreeView1.Nodes.Add(MyEntry, MyEntry)
                         Case 1
                             ' The user root adds a name only if it is not listed yet, but the
                             ' entry still gets its own row.
-                            If CheckedListBox1.FindStringExact(MyAUF) < 0 Then CheckedListBox1.Items.Add(MyAUF)
-                            If Not TreeView1.Nodes.ContainsKey(MyAUF) Then TreeView1.Nodes.Add(MyAUF, MyAUF)
+                            If CheckedListBox1.FindStringExact(MyEntry) < 0 Then CheckedListBox1.Items.Add(MyEntry)
+                            If Not TreeView1.Nodes.ContainsKey(MyEntry) Then TreeView1.Nodes.Add(MyEntry, MyEntry)
                     End Select
-                    MyAUF = Dir()
+                    MyEntry = Dir()
                     MyI = MyI + 1
                 Loop
             Next
@@ -120,7 +120,7 @@ Public Class Form1
         ' The four names read from MUICache are taken off the list, so those folders are not
         ' offered for sorting.
         For MyK = 0 To 3
-            CheckedListBox1.Items.Remove(StSp(MyK))
+            CheckedListBox1.Items.Remove(MyShellFolders(MyK))
         Next
         ' Category folders themselves are taken off the list, so one category cannot be ticked
         ' into another.
