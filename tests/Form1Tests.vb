@@ -1,5 +1,5 @@
-' One test a job, through Form1 as the program shows it, inside the stand-in profile.
-Public Class JobTests
+' Tests of Form1 as the program shows it, inside the stand-in profile.
+Public Class Form1Tests
     Implements IDisposable
 
     Private ReadOnly Form As Form1
